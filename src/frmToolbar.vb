@@ -96,7 +96,7 @@ Public Class frmToolbar
                     Me.cmsDrives.Items(i).ToolTipText = Me.cmsDrives.Items(i).ToolTipText & vbNewLine
                     Me.cmsDrives.Items(i).ToolTipText = Me.cmsDrives.Items(i).ToolTipText & "Available Disk Space " & FormatNumber((d.TotalFreeSpace / 1024 / 1024 / 1024), 2) & " GB  of  " & FormatNumber((d.TotalSize / 1024 / 1024 / 1024), 2) & " GB"
                 End If
-                ' The Tag holds the path that cmsDrives_Click passes to Process.Start.
+                ' The Tag holds the path that cmsDrives_Click passes to OpenPath.
                 Me.cmsDrives.Items(i).Tag = d.Name
                 i += 1
             Next
@@ -132,8 +132,20 @@ Public Class frmToolbar
     Private Sub cmsDrives_Click(sender As ToolStripMenuItem, e As EventArgs) Handles cmsDriveList.Click
 
         Try
-            Process.Start(sender.Tag)
+            OpenPath(sender.Tag)
         Catch : End Try
+    End Sub
+
+    ''' <summary>
+    ''' Hands a file or folder to the desktop's opener: xdg-open on Unix, where Mono's Process.Start
+    ''' does not reach it, else the shell through Process.Start.
+    ''' </summary>
+    Private Sub OpenPath(Path As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & Path & """")
+        Else
+            Process.Start(Path)
+        End If
     End Sub
 
     ''' <summary>
@@ -174,7 +186,7 @@ Public Class frmToolbar
         With sender
             .BorderStyle = BorderStyle.Fixed3D
             Try
-                Process.Start(.Tag)
+                OpenPath(.Tag)
             Catch ex As Exception
                 MessageBox.Show("Failed to open the file !" & vbCrLf & ex.Message, "Oops !", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
@@ -200,9 +212,9 @@ Public Class frmToolbar
     Private Sub Link_MouseHover(sender As PictureBox, e As EventArgs)
         frmTip.lblTip.Text = sender.Tag
         ' sender.Top is in form coordinates; it matches screen coordinates only because the bar's
-        ' Top is 0.
+        ' Top is 0. The tip opens on the screen's side of the bar.
         frmTip.Top = sender.Top
-        frmTip.Left = Me.Left - frmTip.Width
+        frmTip.Left = If(My.Settings.Side = "Left", Me.Right, Me.Left - frmTip.Width)
         frmTip.Show()
     End Sub
 
@@ -340,7 +352,7 @@ Public Class frmToolbar
 
     Private Sub OpenLink_Click() Handles cmsLinkFolder.Click
         Try
-            Process.Start(My.Settings.Path)
+            OpenPath(My.Settings.Path)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error " & ex.Source, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally

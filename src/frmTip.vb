@@ -1,0 +1,3 @@
+Public Class frmTip
+
+End Class
