@@ -35,17 +35,27 @@ Public Class frmToolbar
     ''' </summary>
     Private Sub Load_Drives()
         Dim i As Integer
-        ' empty all dropdown items
+        ' empty all dropdown items, releasing their images
+        For Each Entry As ToolStripItem In Me.cmsDrives.Items
+            Entry.Image.Dispose()
+        Next
         Me.cmsDrives.Items.Clear()
 
-        ' Any error here ends the listing, so later drives and the folder entries are not added.
+        ' Any other error here ends the listing, so later drives and the folder entries are not
+        ' added.
         Try
             ' loading partitions ----
 
             For Each d As IO.DriveInfo In IO.DriveInfo.GetDrives
 
-                ' unknown drive type
-                If d.DriveType = IO.DriveType.Unknown Then
+                ' A drive with no media, such as an empty card reader, or a network drive that is
+                ' gone fails when its label, format or sizes are read, so it is listed by name only.
+                ' An empty optical drive is handled in its own branch below.
+                If Not d.IsReady AndAlso d.DriveType <> IO.DriveType.CDRom Then
+                    Me.cmsDrives.Items.Add(d.Name, My.Resources.drive, AddressOf cmsDrives_Click)
+
+                    ' unknown drive type
+                ElseIf d.DriveType = IO.DriveType.Unknown Then
                     Me.cmsDrives.Items.Add(d.Name & "   [ " & d.VolumeLabel & " ]", My.Resources.Icon_54.ToBitmap, AddressOf cmsDrives_Click)
 
                     Me.cmsDrives.Items(i).ToolTipText = "Disk Type Unknown , Format " & d.DriveFormat
@@ -158,12 +168,14 @@ Public Class frmToolbar
 
         Try
             For Each Link As String In Directory.GetFiles(My.Settings.Path, "*.*")
-                ' Contains tests the full path, so any file whose path holds these names is
-                ' skipped as well.
-                If Link.Contains("Thumbs.db") Or Link.Contains("Desktop.ini") Then Continue For
+                ' Contains tests the full path in any case, so any file whose path holds these names
+                ' is skipped as well.
+                If Link.ToLowerInvariant.Contains("thumbs.db") Or Link.ToLowerInvariant.Contains("desktop.ini") Then Continue For
 
                 Pic = New PictureBox With {.Size = New Size(24, 24), .Location = New Point(5, i), .BackColor = Color.Transparent, .Cursor = Cursors.Hand, .SizeMode = PictureBoxSizeMode.Zoom}
-                Pic.Image = Icon.ExtractAssociatedIcon(Link).ToBitmap
+                Using Associated = Icon.ExtractAssociatedIcon(Link)
+                    Pic.Image = Associated.ToBitmap
+                End Using
                 Pic.Tag = Link
                 Pic.Parent = Me
                 Pic.BringToFront()
@@ -203,7 +215,11 @@ Public Class frmToolbar
             ' The icon grows from 24 to 32 px towards the right and down, into the 12 px gap, so
             ' it must be drawn above its neighbour.
             .BringToFront()
-            .Image = Icon.ExtractAssociatedIcon(.Tag.ToString).ToBitmap
+            Dim Shown = .Image
+            Using Associated = Icon.ExtractAssociatedIcon(.Tag.ToString)
+                .Image = Associated.ToBitmap
+            End Using
+            Shown.Dispose()
             .Height = 32
             .Width = 32
         End With
@@ -221,7 +237,11 @@ Public Class frmToolbar
     Private Sub Link_MouseLeave(sender As PictureBox, e As EventArgs)
         Me.Cursor = Cursors.Default
         With sender
-            .Image = Icon.ExtractAssociatedIcon(.Tag.ToString).ToBitmap
+            Dim Shown = .Image
+            Using Associated = Icon.ExtractAssociatedIcon(.Tag.ToString)
+                .Image = Associated.ToBitmap
+            End Using
+            Shown.Dispose()
             .Height = 24
             .Width = 24
         End With
@@ -340,6 +360,7 @@ Public Class frmToolbar
         For Each i In Me.Controls.Cast(Of Control)().ToList()
             If i.Name = "picBack" Then
             Else
+                i.Image.Dispose()
                 i.Dispose()
             End If
         Next

@@ -120,10 +120,11 @@ Public Module Bar
         Xdo("search --onlyvisible --name ""^" & Title & "$"" sleep 0.5 key " & Keys)
     End Sub
 
-    ''' <summary>Starts Dock.exe in a child process with its own settings, as a user would, and
-    ''' cancels the first start's folder dialog and the message that follows it.</summary>
-    Function StartDock() As Process
-        Dim Start As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Dock.exe") & """") With {.UseShellExecute = False}
+    ''' <summary>Starts Dock.exe in a child process with its own settings, as a user would, through
+    ''' Program and its arguments Before if given, and cancels the first start's folder dialog and the
+    ''' message that follows it.</summary>
+    Function StartDock(Optional Program As String = "mono", Optional Before As String = "") As Process
+        Dim Start As New ProcessStartInfo(Program, Before & """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Dock.exe") & """") With {.UseShellExecute = False}
         Start.EnvironmentVariables("XDG_DATA_HOME") = Folder()
         Dim Child = Process.Start(Start)
         Press("Browse For Folder", "Escape")

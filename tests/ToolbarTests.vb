@@ -162,6 +162,15 @@ Public Class ToolbarTests
             Item(Bar, "cmsDriveList").DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "My Music").PerformClick()
             Assert.Equal({"1", FileIO.SpecialDirectories.MyMusic}, OpenedWith())
         End Using
+        ' A mount whose folder is hidden by a later mount cannot be read, as a drive with no media;
+        ' it must not end the list before the folders.
+        Dim Hidden = Path.Combine(Home, "hidden")
+        Dim Script = Path.Combine(Home, "hidden.sh")
+        File.WriteAllText(Script, "mount --make-rprivate / && mkdir -p '" & Hidden & "/card' && mount --bind / '" & Hidden & "/card' && mount -t tmpfs gone '" & Hidden & "' && exec mono ""$1""")
+        Dim Child = StartDock("unshare", "-m sh """ & Script & """ ")
+        Pick("Down Down Right sleep 0.5 key Up Return")
+        Assert.Equal({"1", FileIO.SpecialDirectories.MyMusic}, OpenedWith())
+        Child.Kill()
     End Sub
 
     <Fact>
