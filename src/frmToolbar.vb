@@ -354,14 +354,14 @@ Public Class frmToolbar
     ''' </summary>
     Private Sub Refresh_Click() Handles mnuRefresh.Click
 
-        Dim i As PictureBox
+        Dim Pic As PictureBox
         ' first delete all picture boxes..
 
-        For Each i In Me.Controls.Cast(Of Control)().ToList()
-            If i.Name = "picBack" Then
+        For Each Pic In Me.Controls.Cast(Of Control)().ToList()
+            If Pic.Name = "picBack" Then
             Else
-                i.Image.Dispose()
-                i.Dispose()
+                Pic.Image.Dispose()
+                Pic.Dispose()
             End If
         Next
         ' after that reload everything
